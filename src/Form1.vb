@@ -169,7 +169,6 @@ Public Class Form1
                 fertigBild.Save(StatusAndSaveDialog.FileName, encoders, encoderParams)
 
                 ProgressBar1.Value += 1
-                stor(True)
                 Dim h As Image
                 For Each h In bilder
                     h.Dispose()
@@ -178,6 +177,10 @@ Public Class Form1
                 bilder.Clear()
                 grafics.Dispose()
                 bilder.Clear()
+                ListBox1.Items.Clear()
+                widt = 0
+                Heigt = 0
+                stor(True)
 
             Catch ex As Exception
                 MsgBox("Zu viele Bilder! Bilddateien haben eine Größenbeschränkung. Versuchen Sie es mit weniger Bildern erneut!")

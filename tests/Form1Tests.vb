@@ -151,6 +151,21 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub Konvertieren_EmptiesList_NextRollStartsAtTop()
+        AddRedAndBlue()
+        Convert("first.png")
+        Assert.Equal(0, form.ListBox1.Items.Count)
+        Assert.False(form.Button2.Enabled OrElse form.Button3.Enabled OrElse form.Button4.Enabled)
+
+        Add(Path.Combine(dir, "b.png"))
+        Convert("second.png")
+        Using roll As New Bitmap(Path.Combine(dir, "second.png"))
+            Assert.Equal(New Size(120, 40), roll.Size)
+            AssertPixel(Color.Blue, roll, 10, 10)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Konvertieren_Jpg_UsesSliderAsQuality()
         AddRedAndBlue()
         form.TrackBar1.Value = 50
