@@ -154,7 +154,7 @@ Public Class Form1
                 Dim encoderParams As New Imaging.EncoderParameters(1)
                 Dim encoders As Imaging.ImageCodecInfo
 
-                If StatusAndSaveDialog.FileName.EndsWith(".jpg") Then
+                If StatusAndSaveDialog.FileName.EndsWith(".jpg") Or StatusAndSaveDialog.FileName.EndsWith(".jpeg") Then
                     ' TrackBar1 ranges from 1 to 100 and is passed directly as the JPEG quality.
                     encoderParams.Param(0) = New Imaging.EncoderParameter(Imaging.Encoder.Quality, TrackBar1.Value) '100%, 100, 90, 80, 70...
                     encoders = GetEncoderInfo("image/jpeg")
@@ -165,8 +165,26 @@ Public Class Form1
                     encoders = GetEncoderInfo("image/png")
                 End If
 
+                If StatusAndSaveDialog.FileName.EndsWith(".bmp") Or StatusAndSaveDialog.FileName.EndsWith(".gif") Then
+                    encoderParams = Nothing
+                    encoders = GetEncoderInfo("image/" & StatusAndSaveDialog.FileName.Substring(StatusAndSaveDialog.FileName.Length - 3))
+                End If
+
                 Dim test As Point = New Point(fertigBild.Width, fertigBild.Height)
-                fertigBild.Save(StatusAndSaveDialog.FileName, encoders, encoderParams)
+                If StatusAndSaveDialog.FileName.EndsWith(".ico") Then
+                    ' GDI+ has no icon encoder: an icon header and one entry (0 stands for 256 pixels
+                    ' or more), followed by the roll as PNG.
+                    Dim png As New IO.MemoryStream
+                    fertigBild.Save(png, Imaging.ImageFormat.Png)
+                    Using ico As New IO.BinaryWriter(IO.File.Create(StatusAndSaveDialog.FileName))
+                        ico.Write(New Byte() {0, 0, 1, 0, 1, 0, If(widt < 256, widt, 0), If(Heigt < 256, Heigt, 0), 0, 0, 1, 0, 32, 0})
+                        ico.Write(CInt(png.Length))
+                        ico.Write(22)
+                        png.WriteTo(ico.BaseStream)
+                    End Using
+                Else
+                    fertigBild.Save(StatusAndSaveDialog.FileName, encoders, encoderParams)
+                End If
 
                 ProgressBar1.Value += 1
                 Dim h As Image

@@ -180,6 +180,24 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub Konvertieren_OtherTypes_WriteThatType()
+        For Each type In {".jpeg|FF-D8", ".bmp|42-4D", ".gif|47-49-46", ".ico|00-00-01-00-01-00-78-64"}
+            Dim name = "out" & type.Split("|"c)(0)
+            AddRedAndBlue()
+            Convert(name)
+            Dim bytes = File.ReadAllBytes(Path.Combine(dir, name))
+            Assert.StartsWith(type.Split("|"c)(1), BitConverter.ToString(bytes))
+            ' The icon's one image, 120x100 in its entry, is the PNG after the 22-byte header.
+            Dim offset = If(name.EndsWith(".ico"), 22, 0)
+            Using roll As New Bitmap(New MemoryStream(bytes, offset, bytes.Length - offset))
+                Assert.Equal(New Size(120, 100), roll.Size)
+                Assert.True(roll.GetPixel(10, 10).R > 200 AndAlso roll.GetPixel(10, 10).B < 60, name)
+                Assert.True(roll.GetPixel(10, 80).B > 200 AndAlso roll.GetPixel(10, 80).R < 60, name)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Qualitaet_ShowsSliderValue()
         form.TrackBar1.Value = 40
         GetType(TrackBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.TrackBar1, {EventArgs.Empty})
