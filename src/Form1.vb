@@ -38,7 +38,14 @@ Public Class Form1
 
                 ' This copy is only measured and then disposed; the one kept in bilder is loaded
                 ' separately.
-                bild = Image.FromFile(i)
+                Try
+                    bild = Image.FromFile(i)
+                Catch ex As Exception
+                    ' The entries before this one all have their image, so this one is at bilder.Count.
+                    ListBox1.Items.RemoveAt(bilder.Count)
+                    MsgBox("Die Datei " & i & " kann nicht als Bild gelesen werden.")
+                    Continue For
+                End Try
 
                 If bild.Width > widt Then
                     widt = bild.Width

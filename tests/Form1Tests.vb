@@ -57,14 +57,16 @@ Public Class Form1Tests
         Find(Of Button)(dialog, Function(b) b.Text = button).PerformClick()
     End Sub
 
-    ' Runs click while a timer answers the modal dialog that it opens, as a user would.
-    Private Shared Sub Answer(click As Action, answerDialog As Action(Of Form))
+    ' Runs click while a timer answers the modal dialogs that it opens in turn, as a user would.
+    Private Shared Sub Answer(click As Action, ParamArray answers As Action(Of Form)())
+        Dim answered = 0
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
                                        If f.Modal Then
-                                           timer.Stop()
-                                           answerDialog(f)
+                                           answered += 1
+                                           If answered = answers.Length Then timer.Stop()
+                                           answers(answered - 1)(f)
                                            Exit For
                                        End If
                                    Next
@@ -73,6 +75,11 @@ Public Class Form1Tests
         click()
         timer.Dispose()
     End Sub
+
+    ' Mono's message box draws its text itself and keeps it in this field.
+    Private Shared Function MessageText(messageBox As Form) As String
+        Return CStr(messageBox.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(messageBox))
+    End Function
 
     Private Shared Sub FileDialog(dialog As Form, names As String, button As String)
         Find(Of ComboBox)(dialog, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = names
@@ -104,6 +111,24 @@ Public Class Form1Tests
         AddRedAndBlue()
         Assert.Equal({Path.Combine(dir, "a.png"), Path.Combine(dir, "b.png")}, form.ListBox1.Items.Cast(Of String)())
         Assert.True(form.Button2.Enabled AndAlso form.Button3.Enabled AndAlso form.Button4.Enabled)
+
+        ' A file that is no picture is named and left out; the list stays in step with the pictures.
+        Dim note = Path.Combine(dir, "note.txt")
+        File.WriteAllText(note, "kein Bild")
+        Dim text = ""
+        Answer(AddressOf form.Button1.PerformClick,
+               Sub(d) FileDialog(d, """" & note & """ """ & Picture("c.png", 100, 50, Color.Lime) & """", "Open"),
+               Sub(d)
+                   text = MessageText(d)
+                   Click(d, "OK")
+               End Sub)
+        Assert.Contains("note.txt", text)
+        Assert.Equal({"a.png", "b.png", "c.png"}, form.ListBox1.Items.Cast(Of String)().Select(AddressOf Path.GetFileName))
+        Assert.True(form.Button1.Enabled)
+        form.ListBox1.SetSelected(2, True)
+        form.Button3.PerformClick()
+        form.Button4.PerformClick()
+        Assert.Equal(New Size(67, 56), form.PictureBox1.Image.Size)
     End Sub
 
     <Fact>
@@ -209,8 +234,7 @@ Public Class Form1Tests
         Dim text = ""
         Answer(AddressOf form.AnleitungToolStripMenuItem.PerformClick,
                Sub(d)
-                   ' Mono's message box draws its text itself and keeps it in this field.
-                   text = CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d))
+                   text = MessageText(d)
                    Click(d, "OK")
                End Sub)
         Assert.Equal(4, text.Split({vbCrLf}, StringSplitOptions.None).Length)
