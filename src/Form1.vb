@@ -201,15 +201,19 @@ Public Class Form1
 
                 bilder.Clear()
                 grafics.Dispose()
+                fertigBild.Dispose()
                 bilder.Clear()
                 ListBox1.Items.Clear()
                 widt = 0
                 Heigt = 0
                 stor(True)
 
-            Catch ex As Exception
+            Catch ex As Exception When TypeOf ex Is OutOfMemoryException OrElse TypeOf ex Is ArgumentException
                 MsgBox("Zu viele Bilder! Bilddateien haben eine Größenbeschränkung. Versuchen Sie es mit weniger Bildern erneut!")
 
+                stor(True)
+            Catch ex As Exception
+                MsgBox(ex.Message)
                 stor(True)
 
             End Try
@@ -250,12 +254,16 @@ Public Class Form1
         Dim d As Image
         For Each d In bilder
             ' Each thumbnail is centred horizontally, and its top is the unscaled offset times ra.
-            gr.DrawImage(d.GetThumbnailImage(d.Width * ra, d.Height * ra, Nothing, Nothing), CSng((67 - (d.Width * ra)) / 2), CSng(pf * ra), CSng(d.Width * ra), CSng(ra * d.Height))
+            Using t As Image = d.GetThumbnailImage(d.Width * ra, d.Height * ra, Nothing, Nothing)
+                gr.DrawImage(t, CSng((67 - (d.Width * ra)) / 2), CSng(pf * ra), CSng(d.Width * ra), CSng(ra * d.Height))
+            End Using
 
             pf = pf + d.Height
             ProgressBar1.Value += 1
             Application.DoEvents()
         Next
+        gr.Dispose()
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = vorschau
         ProgressBar1.Value += 1
 
