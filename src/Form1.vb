@@ -130,12 +130,12 @@ Public Class Form1
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         stor(False)
         Label1.Text = "Konver" & vbCrLf & "tiere"
-        Dim StatusAndSaveDialog As SaveFileDialog
-        StatusAndSaveDialog = New SaveFileDialog
-        StatusAndSaveDialog.Filter = "jpg |*.jpg|jpeg|*.jpeg|bmp|*.bmp|png|*.png|gif|*.gif|ico|*.ico"
-        StatusAndSaveDialog.ShowDialog()
+        Dim saveDialog As SaveFileDialog
+        saveDialog = New SaveFileDialog
+        saveDialog.Filter = "jpg |*.jpg|jpeg|*.jpeg|bmp|*.bmp|png|*.png|gif|*.gif|ico|*.ico"
+        saveDialog.ShowDialog()
 
-        If StatusAndSaveDialog.FileName = "" Then
+        If saveDialog.FileName = "" Then
             stor(True)
         Else
             ProgressBar1.Maximum = ListBox1.Items.Count + 1
@@ -161,36 +161,36 @@ Public Class Form1
                 Dim encoderParams As New Imaging.EncoderParameters(1)
                 Dim encoders As Imaging.ImageCodecInfo
 
-                If StatusAndSaveDialog.FileName.EndsWith(".jpg") Or StatusAndSaveDialog.FileName.EndsWith(".jpeg") Then
+                If saveDialog.FileName.EndsWith(".jpg") Or saveDialog.FileName.EndsWith(".jpeg") Then
                     ' TrackBar1 ranges from 1 to 100 and is passed directly as the JPEG quality.
                     encoderParams.Param(0) = New Imaging.EncoderParameter(Imaging.Encoder.Quality, TrackBar1.Value) '100%, 100, 90, 80, 70...
                     encoders = GetEncoderInfo("image/jpeg")
                 End If
 
-                If StatusAndSaveDialog.FileName.EndsWith(".png") Then
+                If saveDialog.FileName.EndsWith(".png") Then
                     encoderParams.Param(0) = New Imaging.EncoderParameter(Imaging.Encoder.Compression, 6L) '0-6
                     encoders = GetEncoderInfo("image/png")
                 End If
 
-                If StatusAndSaveDialog.FileName.EndsWith(".bmp") Or StatusAndSaveDialog.FileName.EndsWith(".gif") Then
+                If saveDialog.FileName.EndsWith(".bmp") Or saveDialog.FileName.EndsWith(".gif") Then
                     encoderParams = Nothing
-                    encoders = GetEncoderInfo("image/" & StatusAndSaveDialog.FileName.Substring(StatusAndSaveDialog.FileName.Length - 3))
+                    encoders = GetEncoderInfo("image/" & saveDialog.FileName.Substring(saveDialog.FileName.Length - 3))
                 End If
 
                 Dim test As Point = New Point(fertigBild.Width, fertigBild.Height)
-                If StatusAndSaveDialog.FileName.EndsWith(".ico") Then
+                If saveDialog.FileName.EndsWith(".ico") Then
                     ' GDI+ has no icon encoder: an icon header and one entry (0 stands for 256 pixels
                     ' or more), followed by the roll as PNG.
                     Dim png As New IO.MemoryStream
                     fertigBild.Save(png, Imaging.ImageFormat.Png)
-                    Using ico As New IO.BinaryWriter(IO.File.Create(StatusAndSaveDialog.FileName))
+                    Using ico As New IO.BinaryWriter(IO.File.Create(saveDialog.FileName))
                         ico.Write(New Byte() {0, 0, 1, 0, 1, 0, If(widt < 256, widt, 0), If(Heigt < 256, Heigt, 0), 0, 0, 1, 0, 32, 0})
                         ico.Write(CInt(png.Length))
                         ico.Write(22)
                         png.WriteTo(ico.BaseStream)
                     End Using
                 Else
-                    fertigBild.Save(StatusAndSaveDialog.FileName, encoders, encoderParams)
+                    fertigBild.Save(saveDialog.FileName, encoders, encoderParams)
                 End If
 
                 ProgressBar1.Value += 1
