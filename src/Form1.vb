@@ -11,14 +11,14 @@ Public Class Form1
     Dim widt As Integer
     Dim Heigt As Integer
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        stor(False)
+        SetControlsEnabled(False)
         Dim fd As OpenFileDialog
         fd = New OpenFileDialog
         fd.Filter = "Bilddateien |*.jpg;*.jpeg;*.bmp;*.png;*.gif;*.ico|Alle Dateien|*.*"
         fd.Multiselect = True
         fd.ShowDialog()
         If fd.FileNames.Count = 0 Then
-            stor(True)
+            SetControlsEnabled(True)
         Else
             ListBox1.Items.AddRange(fd.FileNames)
             Button2.Enabled = True
@@ -64,37 +64,37 @@ Public Class Form1
 
             Application.DoEvents()
 
-            stor(True)
+            SetControlsEnabled(True)
 
         End If
     End Sub
     ''' <summary>
     ''' Enables or disables the controls together. With an empty list, Button2 to Button4 stay
-    ''' disabled whatever w is, and the status text resets only when enabling.
+    ''' disabled whatever enabled is, and the status text resets only when enabling.
     ''' </summary>
-    Private Sub stor(ByVal w As Boolean)
-        Button1.Enabled = w
+    Private Sub SetControlsEnabled(ByVal enabled As Boolean)
+        Button1.Enabled = enabled
         If ListBox1.Items.Count = 0 Then
             Button2.Enabled = False
             Button3.Enabled = False
             Button4.Enabled = False
         Else
-            Button2.Enabled = w
-            Button3.Enabled = w
-            Button4.Enabled = w
+            Button2.Enabled = enabled
+            Button3.Enabled = enabled
+            Button4.Enabled = enabled
         End If
 
-        TrackBar1.Enabled = w
-        If w = True Then
+        TrackBar1.Enabled = enabled
+        If enabled = True Then
             Label1.Text = "Bereit"
         End If
     End Sub
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        stor(False)
+        SetControlsEnabled(False)
         Label1.Text = "Bilder löschen"
         Dim y, x As Short
         If ListBox1.SelectedItems.Count = 0 Then
-            stor(True)
+            SetControlsEnabled(True)
         Else
             ' Runs from the highest selected index down, so each removal does not shift the
             ' indices still to be removed.
@@ -123,12 +123,12 @@ Public Class Form1
                 Button2.Enabled = False
             End If
 
-            stor(True)
+            SetControlsEnabled(True)
         End If
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        stor(False)
+        SetControlsEnabled(False)
         Label1.Text = "Konver" & vbCrLf & "tiere"
         Dim saveDialog As SaveFileDialog
         saveDialog = New SaveFileDialog
@@ -136,7 +136,7 @@ Public Class Form1
         saveDialog.ShowDialog()
 
         If saveDialog.FileName = "" Then
-            stor(True)
+            SetControlsEnabled(True)
         Else
             ProgressBar1.Maximum = ListBox1.Items.Count + 1
             ProgressBar1.Value = 0
@@ -206,15 +206,15 @@ Public Class Form1
                 ListBox1.Items.Clear()
                 widt = 0
                 Heigt = 0
-                stor(True)
+                SetControlsEnabled(True)
 
             Catch ex As Exception When TypeOf ex Is OutOfMemoryException OrElse TypeOf ex Is ArgumentException
                 MsgBox("Zu viele Bilder! Bilddateien haben eine Größenbeschränkung. Versuchen Sie es mit weniger Bildern erneut!")
 
-                stor(True)
+                SetControlsEnabled(True)
             Catch ex As Exception
                 MsgBox(ex.Message)
-                stor(True)
+                SetControlsEnabled(True)
 
             End Try
 
@@ -236,7 +236,7 @@ Public Class Form1
         Label2.Text = TrackBar1.Value
     End Sub
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        stor(False)
+        SetControlsEnabled(False)
         Label1.Text = "Erzeuge Vorschau"
 
         ProgressBar1.Maximum = ListBox1.Items.Count + 1
@@ -267,7 +267,7 @@ Public Class Form1
         PictureBox1.Image = vorschau
         ProgressBar1.Value += 1
 
-        stor(True)
+        SetControlsEnabled(True)
 
     End Sub
     Private Sub BeendenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BeendenToolStripMenuItem.Click
