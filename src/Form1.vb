@@ -5,11 +5,11 @@ Public Class Form1
     ''' </summary>
     Dim bilder As New List(Of Image)
     ''' <summary>
-    ''' widt is the widest picture and Heigt the sum of all heights, which together give the
+    ''' maxWidth is the widest picture and totalHeight the sum of all heights, which together give the
     ''' combined canvas size. For example, 800x600 plus 1024x300 gives 1024x900.
     ''' </summary>
-    Dim widt As Integer
-    Dim Heigt As Integer
+    Dim maxWidth As Integer
+    Dim totalHeight As Integer
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         SetControlsEnabled(False)
         Dim fd As OpenFileDialog
@@ -47,13 +47,13 @@ Public Class Form1
                     Continue For
                 End Try
 
-                If bild.Width > widt Then
-                    widt = bild.Width
+                If bild.Width > maxWidth Then
+                    maxWidth = bild.Width
                 End If
 
-                ' Heigt keeps growing across calls, so newly added pictures are stacked below
+                ' totalHeight keeps growing across calls, so newly added pictures are stacked below
                 ' earlier ones.
-                Heigt = Heigt + bild.Height
+                totalHeight = totalHeight + bild.Height
 
                 bilder.Add(Image.FromFile(i))
                 bild.Dispose()
@@ -108,15 +108,15 @@ Public Class Form1
 
             ' Rebuilt from the remaining images because a maximum width cannot be undone one
             ' picture at a time.
-            widt = 0
-            Heigt = 0
+            maxWidth = 0
+            totalHeight = 0
 
             Dim d As Image
             For Each d In bilder
-                If d.Width > widt Then
-                    widt = d.Width
+                If d.Width > maxWidth Then
+                    maxWidth = d.Width
                 End If
-                Heigt = Heigt + d.Height
+                totalHeight = totalHeight + d.Height
             Next
 
             If ListBox1.SelectedItems.Count = 0 Then
@@ -144,7 +144,7 @@ Public Class Form1
 
             Try
 
-                Dim fertigBild As New Bitmap(widt, Heigt)
+                Dim fertigBild As New Bitmap(maxWidth, totalHeight)
                 Dim grafics As Graphics = Graphics.FromImage(fertigBild)
 
                 ' pf is the running top offset, so each picture starts where the previous one
@@ -184,7 +184,7 @@ Public Class Form1
                     Dim png As New IO.MemoryStream
                     fertigBild.Save(png, Imaging.ImageFormat.Png)
                     Using ico As New IO.BinaryWriter(IO.File.Create(saveDialog.FileName))
-                        ico.Write(New Byte() {0, 0, 1, 0, 1, 0, If(widt < 256, widt, 0), If(Heigt < 256, Heigt, 0), 0, 0, 1, 0, 32, 0})
+                        ico.Write(New Byte() {0, 0, 1, 0, 1, 0, If(maxWidth < 256, maxWidth, 0), If(totalHeight < 256, totalHeight, 0), 0, 0, 1, 0, 32, 0})
                         ico.Write(CInt(png.Length))
                         ico.Write(22)
                         png.WriteTo(ico.BaseStream)
@@ -204,8 +204,8 @@ Public Class Form1
                 fertigBild.Dispose()
                 bilder.Clear()
                 ListBox1.Items.Clear()
-                widt = 0
-                Heigt = 0
+                maxWidth = 0
+                totalHeight = 0
                 SetControlsEnabled(True)
 
             Catch ex As Exception When TypeOf ex Is OutOfMemoryException OrElse TypeOf ex Is ArgumentException
@@ -243,14 +243,14 @@ Public Class Form1
         ProgressBar1.Value = 0
         Application.DoEvents()
 
-        ' Scales everything to the 67 px preview width. For example, widt 1024 gives ra of about
+        ' Scales everything to the 67 px preview width. For example, maxWidth 1024 gives ra of about
         ' 0.065, so a total height of 900 becomes about 59 px.
-        Dim ra As Double = 67 / widt
-        Dim vorschau As Bitmap = New Bitmap(67, CInt(Heigt * ra))
+        Dim ra As Double = 67 / maxWidth
+        Dim vorschau As Bitmap = New Bitmap(67, CInt(totalHeight * ra))
         Dim gr As Graphics = Graphics.FromImage(vorschau)
         Dim pf As Int64 = 0
         ' The white background shows beside thumbnails that are narrower than the strip.
-        gr.FillRectangle(Brushes.White, New Rectangle(0, 0, 67, Heigt * ra))
+        gr.FillRectangle(Brushes.White, New Rectangle(0, 0, 67, totalHeight * ra))
         Dim d As Image
         For Each d In bilder
             ' Each thumbnail is centred horizontally, and its top is the unscaled offset times ra.
