@@ -177,7 +177,6 @@ Public Class Form1
                     encoders = GetEncoderInfo("image/" & saveDialog.FileName.Substring(saveDialog.FileName.Length - 3))
                 End If
 
-                Dim test As Point = New Point(fertigBild.Width, fertigBild.Height)
                 If saveDialog.FileName.EndsWith(".ico") Then
                     ' GDI+ has no icon encoder: an icon header and one entry (0 stands for 256 pixels
                     ' or more), followed by the roll as PNG.
@@ -202,7 +201,6 @@ Public Class Form1
                 bilder.Clear()
                 grafics.Dispose()
                 fertigBild.Dispose()
-                bilder.Clear()
                 ListBox1.Items.Clear()
                 maxWidth = 0
                 totalHeight = 0
